@@ -99,7 +99,7 @@ Public Class TetraVexForm
     Private Sub TetraVexVak_MouseMove(sender As Object, e As MouseEventArgs)
         Dim tetravexvak = CType(sender, TetraVexVakControl)
         'Drag & Drop initiering
-        If e.X < 0 OrElse e.X > tetravexvak.Width OrElse e.Y < 0 OrElse e.Y > tetravexvak.Height Then
+        If e.Button = MouseButtons.Left AndAlso (e.X < 0 OrElse e.X > tetravexvak.Width OrElse e.Y < 0 OrElse e.Y > tetravexvak.Height) Then
             If puzzelpaneel.Contains(tetravexvak) Then
                 ' Empties the source cell in the model first, so placement checks during the drag
                 ' do not compare against the tile's own old position.

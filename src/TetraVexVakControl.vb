@@ -129,7 +129,7 @@ Public Class TetraVexVakControl
 
     ''' <summary>
     ''' This shadows Control.Enabled. It only hides or shows the tile, and through a Control
-    ''' reference the base property is used. It does not repaint.
+    ''' reference the base property is used. It repaints doek.
     ''' </summary>
     Public Overloads Property Enabled() As Boolean
         Get
@@ -137,12 +137,12 @@ Public Class TetraVexVakControl
         End Get
         Set(ByVal value As Boolean)
             Me._verborgen = Not value
-
+            doek.Invalidate()
         End Set
     End Property
 
     ''' <summary>
-    ''' The order is left, top, right, bottom. Fewer than four elements throws. The change is not
+    ''' The order is left, top, right, bottom. Fewer than four elements throws. The change is
     ''' repainted here.
     ''' </summary>
     Public WriteOnly Property Cijfers() As Integer()
@@ -151,7 +151,7 @@ Public Class TetraVexVakControl
             _cijferboven = value(1)
             _cijferrechts = value(2)
             _cijferonder = value(3)
-
+            doek.Invalidate()
         End Set
     End Property
 

@@ -94,6 +94,9 @@ Public Class TetraVexForm
         inhoudspaneel.ResumeLayout()
         hulppaneel.ResumeLayout()
         puzzelpaneel.ResumeLayout()
+        ' Under Mono an AutoSize form that has grown lays out no child, so the content is
+        ' centred here as well.
+        inhoudspaneel_Resize(Me, EventArgs.Empty)
     End Sub
 
     Private Sub TetraVexVak_MouseMove(sender As Object, e As MouseEventArgs)

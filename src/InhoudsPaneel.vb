@@ -12,6 +12,9 @@ Public Class InhoudsPaneel
         Me.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 50.0))
         Me.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 50.0))
         Me.AutoSize = True
-        Me.Dock = DockStyle.Fill
+        Me.Dock = DockStyle.None
+        ' Not docked and without margin, so the bounds that the form sets on resize hold and the
+        ' AutoSize form does not grow past them.
+        Me.Margin = New Padding(0)
     End Sub
 End Class

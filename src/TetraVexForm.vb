@@ -66,7 +66,7 @@ Public Class TetraVexForm
     End Sub
 
 
-    Private Sub inhoudspaneel_Resize(sender As Object, e As EventArgs) Handles inhoudspaneel.Resize
+    Private Sub inhoudspaneel_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         ' The content is two square panels side by side, so it is kept twice as wide as high and
         ' centred. Example: client 600×400 gives voegtoe 300 and bounds (0, 50, 600, 300).
         Dim voegtoe = Math.Min(ClientSize.Width \ 2, ClientSize.Height)
@@ -94,9 +94,6 @@ Public Class TetraVexForm
         inhoudspaneel.ResumeLayout()
         hulppaneel.ResumeLayout()
         puzzelpaneel.ResumeLayout()
-        ' Under Mono an AutoSize form that has grown lays out no child, so the content is
-        ' centred here as well.
-        inhoudspaneel_Resize(Me, EventArgs.Empty)
     End Sub
 
     Private Sub TetraVexVak_MouseMove(sender As Object, e As MouseEventArgs)

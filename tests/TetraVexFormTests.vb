@@ -68,7 +68,6 @@ Public Class TetraVexFormTests
             form.Show()
             form.Size = New Drawing.Size(1100, 500)
             Application.DoEvents()
-            GetType(Form).GetMethod("OnResizeEnd", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, New Object() {EventArgs.Empty})
             Dim inhoud = CType(Lid(form, "inhoudspaneel"), Control).Bounds
             Dim klant = form.ClientSize
             Assert.Equal(New Drawing.Rectangle((klant.Width - 2 * klant.Height) \ 2, 0, 2 * klant.Height, klant.Height), inhoud)

@@ -76,7 +76,7 @@ Public Class TetraVexForm
     Private Sub TetraVexvakje_QueryContinueDrag(sender As Object, e As QueryContinueDragEventArgs)
         ' Cancels the drag once the cursor leaves the form, so a tile cannot be dropped elsewhere.
         ' The comparisons are strict, so a cursor exactly on the border also cancels.
-        If Not (MousePosition.X > Me.DesktopBounds.Left AndAlso MousePosition.X < Me.DesktopBounds.Right AndAlso MousePosition.Y > Me.DesktopBounds.Top AndAlso MousePosition.Y < Me.DesktopBounds.Bottom) Then
+        If Not (MousePosition.X > Me.Bounds.Left AndAlso MousePosition.X < Me.Bounds.Right AndAlso MousePosition.Y > Me.Bounds.Top AndAlso MousePosition.Y < Me.Bounds.Bottom) Then
             e.Action = DragAction.Cancel
         End If
     End Sub

@@ -79,7 +79,7 @@ Public Class TetraVexVakControl
 
             Dim _stringsize As SizeF
 
-            Using _kwast As New SolidBrush(TetraVexConstants.TetraVexCijfers(_cijferboven).achtergrondkleur)
+            Using _kwast As New SolidBrush(TetraVexConstants.TetraVexCijfers(_cijferboven).achtergrondkleur), _lettertype As New Font("Arial", 15, FontStyle.Bold)
 
                 ' Each edge's triangle runs from its two corners to the centre. With integer
                 ' division, an 80x80 square has its centre at (40,40).
@@ -97,23 +97,23 @@ Public Class TetraVexVakControl
 
                 _graph.FillPolygon(_kwast, New Point() {New Point(doek.Width, 0), New Point(doek.Width \ 2, doek.Height \ 2), New Point(doek.Width, doek.Height)})
 
-                _stringsize = _graph.MeasureString(_cijferboven.ToString, New Font("Arial", 15, FontStyle.Bold))
+                _stringsize = _graph.MeasureString(_cijferboven.ToString, _lettertype)
                 _kwast.Color = TetraVexConstants.TetraVexCijfers(_cijferboven).Voorgrondkleur
                 ' Numbers are centred at 1/6 and 5/6 of the size. For 80, 80 \ 6 = 13 and 80 * 5 \
                 ' 6 = 66, because the multiply comes before the integer divide.
-                _graph.DrawString(_cijferboven.ToString, New Font("Arial", 15, FontStyle.Bold), _kwast, doek.Width \ 2 - _stringsize.Width / 2, (doek.Height \ 6) - _stringsize.Height / 2)
+                _graph.DrawString(_cijferboven.ToString, _lettertype, _kwast, doek.Width \ 2 - _stringsize.Width / 2, (doek.Height \ 6) - _stringsize.Height / 2)
 
-                _stringsize = _graph.MeasureString(_cijferlinks.ToString, New Font("Arial", 15, FontStyle.Bold))
+                _stringsize = _graph.MeasureString(_cijferlinks.ToString, _lettertype)
                 _kwast.Color = TetraVexConstants.TetraVexCijfers(_cijferlinks).Voorgrondkleur
-                _graph.DrawString(_cijferlinks.ToString, New Font("Arial", 15, FontStyle.Bold), _kwast, (doek.Width \ 6) - _stringsize.Width / 2, doek.Height \ 2 - _stringsize.Height / 2)
+                _graph.DrawString(_cijferlinks.ToString, _lettertype, _kwast, (doek.Width \ 6) - _stringsize.Width / 2, doek.Height \ 2 - _stringsize.Height / 2)
 
-                _stringsize = _graph.MeasureString(_cijferrechts.ToString, New Font("Arial", 15, FontStyle.Bold))
+                _stringsize = _graph.MeasureString(_cijferrechts.ToString, _lettertype)
                 _kwast.Color = TetraVexConstants.TetraVexCijfers(_cijferrechts).Voorgrondkleur
-                _graph.DrawString(_cijferrechts.ToString, New Font("Arial", 15, FontStyle.Bold), _kwast, (doek.Width * 5 \ 6) - _stringsize.Width / 2, doek.Height \ 2 - _stringsize.Height / 2)
+                _graph.DrawString(_cijferrechts.ToString, _lettertype, _kwast, (doek.Width * 5 \ 6) - _stringsize.Width / 2, doek.Height \ 2 - _stringsize.Height / 2)
 
-                _stringsize = _graph.MeasureString(_cijferonder.ToString, New Font("Arial", 15, FontStyle.Bold))
+                _stringsize = _graph.MeasureString(_cijferonder.ToString, _lettertype)
                 _kwast.Color = TetraVexConstants.TetraVexCijfers(_cijferonder).Voorgrondkleur
-                _graph.DrawString(_cijferonder.ToString, New Font("Arial", 15, FontStyle.Bold), _kwast, doek.Width \ 2 - _stringsize.Width / 2, (doek.Height * 5 \ 6) - _stringsize.Height / 2)
+                _graph.DrawString(_cijferonder.ToString, _lettertype, _kwast, doek.Width \ 2 - _stringsize.Width / 2, (doek.Height * 5 \ 6) - _stringsize.Height / 2)
 
             End Using
 

@@ -15,7 +15,7 @@ Public Class TetraVexCijfer
         End Get
     End Property
 
-    Public ReadOnly Property achtergrondkleur As Color
+    Public ReadOnly Property Achtergrondkleur As Color
         Get
             Return _achtergrondkleur
         End Get

@@ -44,7 +44,7 @@ Public Class TetraVexForm
                 ' row i, the same order reset uses with GetControlFromPosition(j, i).
                 Dim tetravexvak As New TetraVexVakControl(_model.PuzzelVak(i, j).Links, _model.PuzzelVak(i, j).Boven, _model.PuzzelVak(i, j).Rechts, _model.PuzzelVak(i, j).Onder)
                 AddHandler tetravexvak.MouseMove, AddressOf TetraVexVak_MouseMove
-                AddHandler tetravexvak.QueryContinueDrag, AddressOf TetraVexvakje_QueryContinueDrag
+                AddHandler tetravexvak.QueryContinueDrag, AddressOf TetraVexVakje_QueryContinueDrag
                 hulppaneel.Controls.Add(tetravexvak, j, i)
             Next
         Next
@@ -59,21 +59,21 @@ Public Class TetraVexForm
                 Dim tetravexvak As New TetraVexVakControl
                 AddHandler tetravexvak.DragEnter, AddressOf TetraVexVakje_DragEnter
                 AddHandler tetravexvak.DragDrop, AddressOf TetraVexVakje_DragDrop
-                AddHandler tetravexvak.QueryContinueDrag, AddressOf TetraVexvakje_QueryContinueDrag
+                AddHandler tetravexvak.QueryContinueDrag, AddressOf TetraVexVakje_QueryContinueDrag
                 puzzelpaneel.Controls.Add(tetravexvak, j, i)
             Next
         Next
     End Sub
 
 
-    Private Sub inhoudspaneel_Resize(sender As Object, e As EventArgs) Handles Me.Resize
+    Private Sub TetraVexForm_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         ' The content is two square panels side by side, so it is kept twice as wide as high and
-        ' centred. Example: client 600×400 gives voegtoe 300 and bounds (0, 50, 600, 300).
-        Dim voegtoe = Math.Min(ClientSize.Width \ 2, ClientSize.Height)
-        inhoudspaneel.SetBounds((ClientSize.Width - 2 * voegtoe) \ 2, (ClientSize.Height - voegtoe) \ 2, voegtoe * 2, voegtoe)
+        ' centred. Example: client 600×400 gives zijde 300 and bounds (0, 50, 600, 300).
+        Dim zijde = Math.Min(ClientSize.Width \ 2, ClientSize.Height)
+        inhoudspaneel.SetBounds((ClientSize.Width - 2 * zijde) \ 2, (ClientSize.Height - zijde) \ 2, zijde * 2, zijde)
     End Sub
 
-    Private Sub TetraVexvakje_QueryContinueDrag(sender As Object, e As QueryContinueDragEventArgs)
+    Private Sub TetraVexVakje_QueryContinueDrag(sender As Object, e As QueryContinueDragEventArgs)
         ' Cancels the drag once the cursor leaves the form, so a tile cannot be dropped elsewhere.
         ' The comparisons are strict, so a cursor exactly on the border also cancels.
         If Not (MousePosition.X > Me.Bounds.Left AndAlso MousePosition.X < Me.Bounds.Right AndAlso MousePosition.Y > Me.Bounds.Top AndAlso MousePosition.Y < Me.Bounds.Bottom) Then
@@ -140,8 +140,8 @@ Public Class TetraVexForm
 
                 ' The drop was refused or cancelled, so the board tile is written back into the
                 ' model cell cleared before the drag. Tray tiles need no model update.
-                Dim value = tetravexvak.ToString.Split(New Char() {" "c})
-                _model.wijzigGebruikersOplossing(puzzelpaneel.GetCellPosition(tetravexvak).Row, puzzelpaneel.GetCellPosition(tetravexvak).Column, New TetraVexVak(Convert.ToInt32(value(0)), Convert.ToInt32(value(1)), Convert.ToInt32(value(2)), Convert.ToInt32(value(3))))
+                Dim waarden = tetravexvak.ToString.Split(New Char() {" "c})
+                _model.wijzigGebruikersOplossing(puzzelpaneel.GetCellPosition(tetravexvak).Row, puzzelpaneel.GetCellPosition(tetravexvak).Column, New TetraVexVak(Convert.ToInt32(waarden(0)), Convert.ToInt32(waarden(1)), Convert.ToInt32(waarden(2)), Convert.ToInt32(waarden(3))))
 
             End If
         End If

@@ -46,7 +46,7 @@ Public Class TetraVexModel
         Dim puzzelOnderdeel As TetraVexVak
 
         For Each puzzelOnderdeel In _oplossing
-            tijdelijk.Add(puzzelonderdeel)
+            tijdelijk.Add(puzzelOnderdeel)
         Next
 
         Dim uitwisselIndex As Integer

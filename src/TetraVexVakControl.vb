@@ -79,21 +79,21 @@ Public Class TetraVexVakControl
 
             Dim _stringsize As SizeF
 
-            Using _kwast As New SolidBrush(TetraVexConstants.TetraVexCijfers(_cijferboven).achtergrondkleur), _lettertype As New Font("Arial", 15, FontStyle.Bold)
+            Using _kwast As New SolidBrush(TetraVexConstants.TetraVexCijfers(_cijferboven).Achtergrondkleur), _lettertype As New Font("Arial", 15, FontStyle.Bold)
 
                 ' Each edge's triangle runs from its two corners to the centre. With integer
                 ' division, an 80x80 square has its centre at (40,40).
                 _graph.FillPolygon(_kwast, New Point() {New Point(0, 0), New Point(doek.Width \ 2, doek.Height \ 2), New Point(doek.Width, 0)})
 
-                _kwast.Color = TetraVexConstants.TetraVexCijfers(_cijferlinks).achtergrondkleur
+                _kwast.Color = TetraVexConstants.TetraVexCijfers(_cijferlinks).Achtergrondkleur
 
                 _graph.FillPolygon(_kwast, New Point() {New Point(0, 0), New Point(doek.Width \ 2, doek.Height \ 2), New Point(0, doek.Height)})
 
-                _kwast.Color = TetraVexConstants.TetraVexCijfers(_cijferonder).achtergrondkleur
+                _kwast.Color = TetraVexConstants.TetraVexCijfers(_cijferonder).Achtergrondkleur
 
                 _graph.FillPolygon(_kwast, New Point() {New Point(0, doek.Height), New Point(doek.Width \ 2, doek.Height \ 2), New Point(doek.Width, doek.Height)})
 
-                _kwast.Color = TetraVexConstants.TetraVexCijfers(_cijferrechts).achtergrondkleur
+                _kwast.Color = TetraVexConstants.TetraVexCijfers(_cijferrechts).Achtergrondkleur
 
                 _graph.FillPolygon(_kwast, New Point() {New Point(doek.Width, 0), New Point(doek.Width \ 2, doek.Height \ 2), New Point(doek.Width, doek.Height)})
 

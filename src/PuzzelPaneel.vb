@@ -7,19 +7,19 @@ Public Class PuzzelPaneel
                     ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer, True)
         Me.UpdateStyles()
 
-        Me.RowCount = 3
-        Me.ColumnCount = 3
+        Me.RowCount = DIMENSIE
+        Me.ColumnCount = DIMENSIE
         Me.AutoSize = True
         Me.Dock = DockStyle.Fill
 
         ' Each column gets 100 / 3 ≈ 33.3 %, so the three columns fill the whole width.
-        Me.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100.0 / 3))
-        Me.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100.0 / 3))
-        Me.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100.0 / 3))
+        Me.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100.0 / DIMENSIE))
+        Me.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100.0 / DIMENSIE))
+        Me.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100.0 / DIMENSIE))
 
-        Me.RowStyles.Add(New RowStyle(SizeType.Percent, 100.0 / 3))
-        Me.RowStyles.Add(New RowStyle(SizeType.Percent, 100.0 / 3))
-        Me.RowStyles.Add(New RowStyle(SizeType.Percent, 100.0 / 3))
+        Me.RowStyles.Add(New RowStyle(SizeType.Percent, 100.0 / DIMENSIE))
+        Me.RowStyles.Add(New RowStyle(SizeType.Percent, 100.0 / DIMENSIE))
+        Me.RowStyles.Add(New RowStyle(SizeType.Percent, 100.0 / DIMENSIE))
 
         ' A 40-pixel gap on every side keeps this board apart from the next board in the
         ' layout.

@@ -60,7 +60,7 @@ Public Class TetraVexModel
             tijdelijk(uitwisselIndex) = tijdelijk(tijdelijk.Count - 1 - i)
             tijdelijk(tijdelijk.Count - i - 1) = stukEenTijdelijk
             ' Fills the tray row by row: i = 5 goes to (1, 2).
-            _puzzelstukjes(i \ 3, i Mod 3) = stukEenTijdelijk
+            _puzzelstukjes(i \ DIMENSIE, i Mod DIMENSIE) = stukEenTijdelijk
         Next
     End Sub
 
@@ -124,9 +124,9 @@ Public Class TetraVexModel
         Dim gelijk As Boolean
         Dim index = 0
         gelijk = True
-        While index < 3 AndAlso gelijk <> False
+        While index < DIMENSIE AndAlso gelijk <> False
             Dim j = 0
-            While j < 3 AndAlso gelijk <> False
+            While j < DIMENSIE AndAlso gelijk <> False
                 gelijk = _oplossing(index, j).Equals(_gebruikers_oplossing(index, j))
                 j = j + 1
             End While

@@ -58,7 +58,7 @@ Public Class TetraVexModel
             uitwisselIndex = TetraVexConstants.randgen.Next(0, (tijdelijk.Count - i))
             stukEenTijdelijk = tijdelijk(uitwisselIndex)
             tijdelijk(uitwisselIndex) = tijdelijk(tijdelijk.Count - 1 - i)
-            tijdelijk(tijdelijk.Count - i - 1) = stukEenTijdelijk
+            tijdelijk(tijdelijk.Count - 1 - i) = stukEenTijdelijk
             ' Fills the tray row by row: i = 5 goes to (1, 2).
             _puzzelstukjes(i \ DIMENSIE, i Mod DIMENSIE) = stukEenTijdelijk
         Next
@@ -124,9 +124,9 @@ Public Class TetraVexModel
         Dim gelijk As Boolean
         Dim index = 0
         gelijk = True
-        While index < DIMENSIE AndAlso gelijk <> False
+        While index < DIMENSIE AndAlso gelijk
             Dim j = 0
-            While j < DIMENSIE AndAlso gelijk <> False
+            While j < DIMENSIE AndAlso gelijk
                 gelijk = _oplossing(index, j).Equals(_gebruikers_oplossing(index, j))
                 j = j + 1
             End While

@@ -28,7 +28,7 @@ Public Class TetraVexVak
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
         ' A null argument gives False. An object of another type makes CType throw.
         Dim vak As TetraVexVak = CType(obj, TetraVexVak)
-        Return Not (vak Is Nothing) AndAlso Links = vak.Links AndAlso Boven = vak.Boven AndAlso Rechts = vak.Rechts AndAlso Onder = vak.Onder
+        Return vak IsNot Nothing AndAlso Links = vak.Links AndAlso Boven = vak.Boven AndAlso Rechts = vak.Rechts AndAlso Onder = vak.Onder
     End Function
 
     Public Property Links() As Integer

@@ -11,7 +11,7 @@ Public Class TetraVexFormTests
         Return CType(Lid(form, paneel), TableLayoutPanel).GetControlFromPosition(kolom, rij)
     End Function
 
-    Private Shared Function Sleep(vak As TetraVexVakControl, gebeurtenis As String, tekst As String) As DragEventArgs
+    Private Shared Function Slepen(vak As TetraVexVakControl, gebeurtenis As String, tekst As String) As DragEventArgs
         Dim e As New DragEventArgs(New DataObject(tekst), 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
         GetType(Control).GetMethod(gebeurtenis, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(vak, New Object() {e})
         Return e
@@ -40,14 +40,14 @@ Public Class TetraVexFormTests
             ToontNieuwePuzzel(form)
             Dim stuk = Vak(form, "hulppaneel", 0, 0).ToString
             Dim doel = Vak(form, "puzzelpaneel", 0, 0)
-            Assert.Equal(DragDropEffects.All, Sleep(doel, "OnDragEnter", stuk).Effect)
-            Sleep(doel, "OnDragDrop", stuk)
+            Assert.Equal(DragDropEffects.All, Slepen(doel, "OnDragEnter", stuk).Effect)
+            Slepen(doel, "OnDragDrop", stuk)
             Assert.True(doel.Enabled)
             Assert.Equal(stuk, doel.ToString)
             ' A piece whose left edge differs from the right edge of the placed piece is refused.
             Dim rechts = CInt(stuk.Split(" "c)(2))
             Dim fout = $"{(rechts + 1) Mod 10} {rechts} {rechts} {rechts}"
-            Assert.Equal(DragDropEffects.None, Sleep(Vak(form, "puzzelpaneel", 0, 1), "OnDragEnter", fout).Effect)
+            Assert.Equal(DragDropEffects.None, Slepen(Vak(form, "puzzelpaneel", 0, 1), "OnDragEnter", fout).Effect)
         End Using
     End Sub
 
@@ -55,7 +55,7 @@ Public Class TetraVexFormTests
     Public Sub ResetMenuGeeftEenNieuwePuzzel()
         Using form As New TetraVexForm
             Dim oud = LadeTekst(form)
-            Sleep(Vak(form, "puzzelpaneel", 1, 1), "OnDragDrop", oud(0))
+            Slepen(Vak(form, "puzzelpaneel", 1, 1), "OnDragDrop", oud(0))
             CType(Lid(form, "ResetToolStripMenuItem"), ToolStripMenuItem).PerformClick()
             ToontNieuwePuzzel(form)
             Assert.NotEqual(oud, LadeTekst(form))
